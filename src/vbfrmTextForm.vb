@@ -1,0 +1,5 @@
+''' <summary>
+''' Text window: HsFindAllset writes all settings and loaded bells into TextRTBox.
+''' </summary>
+Public Class vbfrmTextForm
+End Class
