@@ -12,9 +12,8 @@ Partial Module BellScheduleHelper
                 VbfrmXYBYMain.ToolXDangQianFangAn.Text = "当前方案(临时)：当前窗体中的铃声方案"
                 Exit Sub
             Else
-                ' A blank time ends the list here, and the scheme label at the end of the loop is
-                ' not updated.
-                If VbfrmEditTime.DataGridView1.Rows(I).Cells("A1").Value = "" Then Exit Sub
+                ' A blank time ends the list here.
+                If VbfrmEditTime.DataGridView1.Rows(I).Cells("A1").Value = "" Then Exit For
                 ' The time must be exactly four digits and at most 2359, for example 0730. Text
                 ' that is not a number raises an error and goes to FleW.
                 If CInt(VbfrmEditTime.DataGridView1.Rows(I).Cells("A1").Value) > 2359 OrElse Len(VbfrmEditTime.DataGridView1.Rows(I).Cells("A1").Value) <> 4 Then GoTo Fle00
@@ -22,7 +21,7 @@ Partial Module BellScheduleHelper
                 If Right(VbfrmEditTime.DataGridView1.Rows(I).Cells("A3").Value, 3) <> "mp3" Then GoTo Fle01
                 szTimer(I) = VbfrmEditTime.DataGridView1.Rows(I).Cells("A1").Value
                 szName(I) = VbfrmEditTime.DataGridView1.Rows(I).Cells("A2").Value
-                szPath(I) = VbfrmEditTime.DataGridView1.Rows(I).Cells("A3").Value
+                szPath(I) = Application.StartupPath & "\media\" & VbfrmEditTime.DataGridView1.Rows(I).Cells("A3").Value
                 ' Rows after index 100 are never read.
                 If I >= 100 Then
                     VbfrmXYBYMain.ToolXDangQianFangAn.Text = "当前方案(临时)：当前窗体中的铃声方案"
