@@ -97,12 +97,7 @@ Public Class PlayerTests
                 Dim daily As String = IO.Path.Combine(folder, "每天.fls"), early As String = IO.Path.Combine(folder, "提前.fls")
                 SaveList(daily, {"0800", "第一节", "上课.mp3"})
                 SaveList(early, {"0730", "第一节", "上课.mp3"})
-                Dim settings As VbfrmSet = MyProject.Forms.VbfrmSet
-                settings.Show()
-                settings.DailyFileTextBox.Text = daily
-                settings.WeekendDayComboBox.Text = "星期五"
-                settings.EarlyFileTextBox.Text = early
-                settings.Button7.PerformClick()
+                SaveSettings(daily, "", early, "星期五")
                 Dim player As VbfrmBoYingZhuShou = StartPlayer()
                 ComputeWeekNumber()
                 player.Show()

@@ -13,12 +13,7 @@ Public Class SettingsWindowTests
     End Function
 
     Private Shared Function Fill(ByVal files As String(), ByVal weekday As String) As VbfrmSet
-        Dim settings As VbfrmSet = MyProject.Forms.VbfrmSet
-        settings.Show()
-        settings.DailyFileTextBox.Text = files(0)
-        settings.WeekendDayComboBox.Text = weekday
-        settings.EarlyFileTextBox.Text = files(1)
-        settings.BreakFileTextBox.Text = files(2)
+        Dim settings As VbfrmSet = FillSettings(files(0), files(2), files(1), weekday)
         settings.radiobtIsGaoZhong.Checked = True
         Return settings
     End Function

@@ -81,14 +81,20 @@ Friend Module Ui
     End Sub
 
     ''' <summary>
-    ''' Writes vbProHT.set as the settings window's 确定 does.
+    ''' Opens the settings window and fills it; SaveSettings then writes vbProHT.set with its 确定.
     ''' </summary>
-    Friend Sub SaveSettings(ByVal dailyList As String, Optional ByVal breakList As String = "")
+    Friend Function FillSettings(ByVal dailyList As String, Optional ByVal breakList As String = "", Optional ByVal earlyList As String = "", Optional ByVal weekday As String = "无") As VbfrmSet
         Dim settings As VbfrmSet = MyProject.Forms.VbfrmSet
         settings.Show()
         settings.DailyFileTextBox.Text = dailyList
+        settings.WeekendDayComboBox.Text = weekday
+        settings.EarlyFileTextBox.Text = earlyList
         settings.BreakFileTextBox.Text = breakList
-        settings.Button7.PerformClick()
+        Return settings
+    End Function
+
+    Friend Sub SaveSettings(ByVal dailyList As String, Optional ByVal breakList As String = "", Optional ByVal earlyList As String = "", Optional ByVal weekday As String = "无")
+        FillSettings(dailyList, breakList, earlyList, weekday).Button7.PerformClick()
     End Sub
 
     '处理消息直到条件成立

@@ -4,8 +4,6 @@
 ' {"code":10000,"data":N}: N is 1 for a Saturday or Sunday, 3 for a date given on its command line,
 ' else 0.
 ' Usage: HolidayServer PORT [yyyyMMdd ...]
-Imports System.Net
-Imports System.Net.Sockets
 
 Public Module HolidayServer
     Public Sub Main(ByVal args As String())
