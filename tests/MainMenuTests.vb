@@ -144,6 +144,20 @@ Public Class MainMenuTests
     End Sub
 
     <Fact>
+    Public Sub NewInstallOffersTheBreakFolderChoice()
+        Dim lastFixed As String = IO.DriveInfo.GetDrives().Last(Function(drive) drive.DriveType = IO.DriveType.Fixed).Name
+        Dim kxFolder As String = IO.Path.Combine(lastFixed, "课间播放")
+        Dim made As Boolean = Not IO.Directory.Exists(kxFolder)
+        Run(Sub()
+                IO.Directory.CreateDirectory(AppFile("课间播放"))
+                Main().新建课间播放ToolStripMenuItem.PerformClick()
+                Assert.Contains("选择播放文件夹", Main().ToolS2Folder.Items.Cast(Of String))
+                Assert.True(IO.Directory.Exists(kxFolder))
+            End Sub)
+        If made AndAlso IO.Directory.Exists(kxFolder) Then IO.Directory.Delete(kxFolder, True)
+    End Sub
+
+    <Fact>
     Public Sub QuickFillPutsTheToolbarValuesIntoTheRow()
         Run(Sub()
                 Dim folder As String = NewFolder()

@@ -1,8 +1,8 @@
 ''' <summary>
 ''' Runs each test on one STA thread of its own, as the program runs on its UI thread, so the forms'
 ''' default instances are fresh. Message boxes are closed and their texts kept; a file dialog takes
-''' the next queued path. The program's folder is Application.StartupPath: its vbProHT.set, media
-''' and temp are removed after each test.
+''' the next queued path. The program's folder is Application.StartupPath: its vbProHT.set,
+''' temp and 课间播放 are removed after each test.
 ''' </summary>
 Friend Module Ui
     Friend Messages As New List(Of String)
@@ -28,6 +28,7 @@ Friend Module Ui
                     FileClose()
                     If IO.File.Exists(AppFile("vbProHT.set")) Then IO.File.Delete(AppFile("vbProHT.set"))
                     If IO.Directory.Exists(AppFile("temp")) Then IO.Directory.Delete(AppFile("temp"), True)
+                    If IO.Directory.Exists(AppFile("课间播放")) Then IO.Directory.Delete(AppFile("课间播放"), True)
                 End Try
             End Sub)
         worker.SetApartmentState(Threading.ApartmentState.STA)
