@@ -146,6 +146,7 @@ StrErro:
                 ' This title marks the list as new, so Save asks for a file name instead of
                 ' writing back into the auto-save file.
                 vbfrmEditTime.Text = "新建铃声"
+                HistoryOrQuickMode = 1
                 FileClose()
                 vbfrmEditTime.MdiParent = vbfrmXYBYMain
                 vbfrmEditTime.WindowState = FormWindowState.Maximized
@@ -177,6 +178,7 @@ StrErro:
                     i += 1
                 End While
                 vbfrmEditTime.Text = "新建课间播放"
+                HistoryOrQuickMode = 2
                 FileClose()
                 vbfrmEditTime.MdiParent = vbfrmXYBYMain
                 vbfrmEditTime.WindowState = FormWindowState.Maximized
@@ -205,7 +207,7 @@ StrErro:
         Select Case SaveOrSaveAs
             Case "SaveAs"
                 '直接另存为文件
-                If Right(vbfrmEditTime.Text, 3) = "fls" Then
+                If Right(vbfrmEditTime.Text, 3) = "fls" Or vbfrmEditTime.Text = "新建铃声" Then
                     vbfrmXYBYMain.SaveFileDialog1.Filter = "铃声文件（*.fls)|*.fls"
                     vbfrmXYBYMain.SaveFileDialog1.FileName = ""
                     vbfrmXYBYMain.SaveFileDialog1.ShowDialog()
@@ -220,7 +222,10 @@ StrErro:
                         FileClose()
                         Exit Sub
                     End If
-                ElseIf Right(vbfrmEditTime.Text, 3) = "fkx" Then
+                    If Dir(FileTrueName, FileAttribute.Normal) <> "" Then
+                        Kill(FileTrueName)
+                    End If
+                ElseIf Right(vbfrmEditTime.Text, 3) = "fkx" Or vbfrmEditTime.Text = "新建课间播放" Then
                     vbfrmXYBYMain.SaveFileDialog1.Filter = "铃声文件（*.fkx)|*.fkx"
                     vbfrmXYBYMain.SaveFileDialog1.FileName = ""
                     vbfrmXYBYMain.SaveFileDialog1.ShowDialog()
@@ -233,6 +238,9 @@ StrErro:
                     If HsIsKxErro(1) = "No" Then
                         FileClose()
                         Exit Sub
+                    End If
+                    If Dir(FileTrueName, FileAttribute.Normal) <> "" Then
+                        Kill(FileTrueName)
                     End If
                 End If
             Case "Save"
@@ -247,15 +255,15 @@ StrErro:
                     End If
                     FileClose()
                     FKFile = FreeFile()
-                    ' OpenMode.Random does not shorten an existing file, so it is deleted first.
-                    ' Otherwise records from a longer earlier list would stay after the new ones
-                    ' and be read back on open.
-                    If Dir(FileTrueName, FileAttribute.Normal) <> "" Then
-                        Kill(FileTrueName)
-                    End If
+                    ' OpenMode.Random does not shorten an existing file, so it is deleted once the
+                    ' check passes. Otherwise records from a longer earlier list would stay after
+                    ' the new ones and be read back on open.
                     If HsIsErro(1) = "No" Then
                         FileClose()
                         Exit Sub
+                    End If
+                    If Dir(FileTrueName, FileAttribute.Normal) <> "" Then
+                        Kill(FileTrueName)
                     End If
                 ElseIf vbfrmEditTime.Text = "新建课间播放" Then
                     vbfrmXYBYMain.SaveFileDialog1.Filter = "铃声文件（*.fkx)|*.fkx"
@@ -267,12 +275,12 @@ StrErro:
                     End If
                     FileClose()
                     FKFile = FreeFile()
-                    If Dir(FileTrueName, FileAttribute.Normal) <> "" Then
-                        Kill(FileTrueName)
-                    End If
                     If HsIsKxErro(1) = "No" Then
                         FileClose()
                         Exit Sub
+                    End If
+                    If Dir(FileTrueName, FileAttribute.Normal) <> "" Then
+                        Kill(FileTrueName)
                     End If
                 Else
                     '不是新建文件//注意有两中情况，一种是另存为的文件，
@@ -284,24 +292,24 @@ StrErro:
                         FKFile = FreeFile()
                         ' The existing file is deleted for the same reason as for a new list:
                         ' Random mode keeps the old file length.
-                        If Dir(FileTrueName, FileAttribute.Normal) <> "" Then
-                            Kill(FileTrueName)
-                        End If
                         If HsIsErro(1) = "No" Then
                             FileClose()
                             Exit Sub
+                        End If
+                        If Dir(FileTrueName, FileAttribute.Normal) <> "" Then
+                            Kill(FileTrueName)
                         End If
                     ElseIf Right(vbfrmEditTime.Text, 3) = "fkx" Then
                         '保存已有文件
                         FileTrueName = vbfrmEditTime.Text
                         FileClose()
                         FKFile = FreeFile()
-                        If Dir(FileTrueName, FileAttribute.Normal) <> "" Then
-                            Kill(FileTrueName)
-                        End If
                         If HsIsKxErro(1) = "No" Then
                             FileClose()
                             Exit Sub
+                        End If
+                        If Dir(FileTrueName, FileAttribute.Normal) <> "" Then
+                            Kill(FileTrueName)
                         End If
                     ElseIf Left(vbfrmEditTime.Text, 2) = "查看" Then
                         Exit Sub

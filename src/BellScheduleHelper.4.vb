@@ -37,12 +37,12 @@ Partial Module BellScheduleHelper
         Dim zxDriveX As Integer = 0
         For Md5Num = 0 To mDriveInfo.Length - 1
             If mDriveInfo(Md5Num).DriveType = DriveType.Fixed Then
-                zxDriveX = zxDriveX + 1
+                zxDriveX = Md5Num + 1
             End If
         Next
-        ' Uses the drive at position (number of fixed drives − 1) in GetDrives order; for example,
-        ' two fixed drives select index 1. With no fixed drive the index is −1, which raises and
-        ' ends the sub at jxerr with the lists only partly filled.
+        ' zxDriveX is the 1-based index of the last fixed drive, the one HsKongXianFolder copies
+        ' to. With no fixed drive the index is −1, which raises and ends the sub at jxerr with the
+        ' lists only partly filled.
         If My.Computer.FileSystem.DirectoryExists(mDriveInfo(zxDriveX - 1).Name & "课间播放\") = True Then
             Dim rInfo As New DirectoryInfo(mDriveInfo(zxDriveX - 1).Name & "课间播放\")
             Dim di As DirectoryInfo
@@ -188,10 +188,10 @@ swer:
 
         RecNum = 0
         If StrIngMusic = "" Then Return
-        If (My.Computer.FileSystem.DirectoryExists(StrIngMusic) And Directory.GetFiles(StrIngMusic, "*.*", SearchOption.AllDirectories).Length > 0) = False Then Return
+        If (My.Computer.FileSystem.DirectoryExists(StrIngMusic) AndAlso Directory.GetFiles(StrIngMusic, "*.*", SearchOption.AllDirectories).Length > 0) = False Then Return
         For Each foundMusicFile As String In My.Computer.FileSystem.GetFiles(StrIngMusic, FileIO.SearchOption.SearchAllSubDirectories, "*.*")
 
-            If IsAudioFile(Trim(Right(foundMusicFile, 3))) Then
+            If IsAudioFile(LCase(Mid(Path.GetExtension(foundMusicFile), 2))) Then
                 szKxPlay(RecNum) = Trim(foundMusicFile)
                 ' szPlayNum holds the index of the last filled slot, not the count; three files
                 ' give 2.

@@ -7,8 +7,8 @@ Partial Module BellScheduleHelper
         ' An empty first time slot means no bell table has been loaded, so no window is set.
         If szTimer(0) = 0 Then Exit Sub '表错误.退出
 
-        ' Only a return of 1 (a user slot found and its files loaded) skips the timetable; 0 (no
-        ' slot near) and 2 (file error, slots reset) fall through.
+        ' Only a return of 1 (a user slot found, and its files loaded if its folder has any) skips
+        ' the timetable; 0 (no slot near) and 2 (file error, slots reset) fall through.
         If HsUerSetKjPlayTime() = 1 Then Exit Sub
         '检查是否添加开学放歌
 
@@ -279,9 +279,9 @@ L1:
             With fhead
                 If Trim(.Time) = Left(WeekNumber, 1) Then
                     If Len(Trim(.Name)) = 8 Then
-                        ' A slot is matched when its start is less than 10 ahead, or when the
-                        ' current time lies strictly inside it.
-                        If NowTimeed < CInt(Left(.Name, 4)) And CInt(Left(.Name, 4)) - NowTimeed < 10 Then
+                        ' A slot is matched when its start is less than 10 minutes ahead, or when
+                        ' the current time lies strictly inside it.
+                        If NowTimeed < CInt(Left(.Name, 4)) And CInt(Left(.Name, 2)) * 60 + CInt(Mid(.Name, 3, 2)) - ((NowTimeed \ 100) * 60 + NowTimeed Mod 100) < 10 Then
                             StarTTime = CInt(Left(.Name, 4))
                             EndKxTime = CInt(Right(.Name, 4))
                             smpath = Trim(.Mpath)
@@ -295,7 +295,7 @@ L1:
                     End If
                 ElseIf CInt(Trim(.Time)) = 0 Then
                     If Len(Trim(.Name)) = 8 Then
-                        If NowTimeed < CInt(Left(.Name, 4)) And CInt(Left(.Name, 4)) - NowTimeed < 10 Then
+                        If NowTimeed < CInt(Left(.Name, 4)) And CInt(Left(.Name, 2)) * 60 + CInt(Mid(.Name, 3, 2)) - ((NowTimeed \ 100) * 60 + NowTimeed Mod 100) < 10 Then
                             StarTTime = CInt(Left(.Name, 4))
                             EndKxTime = CInt(Right(.Name, 4))
                             smpath = Trim(.Mpath)
@@ -325,11 +325,11 @@ L0:
         ' A matched slot with an empty path falls through to L1, which resets the slots and
         ' returns 2.
         If smpath <> "" Then
-            If My.Computer.FileSystem.DirectoryExists(smpath) And Directory.GetFiles(smpath, "*.*", SearchOption.AllDirectories).Length > 0 Then
+            If My.Computer.FileSystem.DirectoryExists(smpath) AndAlso Directory.GetFiles(smpath, "*.*", SearchOption.AllDirectories).Length > 0 Then
 
                 For Each foundFile As String In My.Computer.FileSystem.GetFiles(smpath, Microsoft.VisualBasic.FileIO.SearchOption.SearchAllSubDirectories, "*.*")
-                    ' Only the last three characters of the path are passed as the extension.
-                    If IsAudioFile(Trim(Right(foundFile, 3))) <> 0 Then
+                    ' The extension is passed without its dot and in lower case.
+                    If IsAudioFile(LCase(Mid(Path.GetExtension(foundFile), 2))) <> 0 Then
                         szKxPlay(n) = Trim(foundFile)
                         ' szPlayNum holds the index of the last file loaded, not the count.
                         szPlayNum = n

@@ -431,6 +431,7 @@ ErrHsSetReDoErr:
                 If vbProProgressHead.Time = "" Then
                     vbProProgressHead.Time = CStr(0)
                 End If
+                FileClose()
                 ' Time is a string, so a non-numeric value fails the conversion to Integer and
                 ' returns 5.
                 Return vbProProgressHead.Time

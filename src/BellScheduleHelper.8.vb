@@ -14,7 +14,7 @@ Partial Module BellScheduleHelper
             For n As Integer = 99 To 1 Step -1
                 If szTimer(n) > 1635 And szTimer(n - 1) < 1800 Then
                     StarTTime = szTimer(n - 1)
-                    Dim k1 As Integer = CInt(Left(szTimer(n - 1), 2))
+                    Dim k1 As Integer = szTimer(n - 1) \ 100
                     ' Right() returns text, and adding 30 makes it a number: 1650 gives 16 and 80,
                     ' then 17 and 20, so 1720.
                     Dim k2 As Integer = CInt(Right(szTimer(n - 1), 2) + 30)

@@ -261,11 +261,11 @@ L4:
         Try
             Dim userRoot As RegistryKey = Registry.ClassesRoot
             Dim subkey As RegistryKey = userRoot.CreateSubKey("MIME\Database\Content Type\application/json")
-            If My.Computer.Registry.GetValue("HKEY_CLASSES_ROOT\ MIME \ Database \ Content Type\application/json", "CLSID", Nothing) Is Nothing Then
+            If My.Computer.Registry.GetValue("HKEY_CLASSES_ROOT\MIME\Database\Content Type\application/json", "CLSID", Nothing) Is Nothing Then
                 subkey.SetValue("CLSID", "{25336920-03F9-11cf-8FD0-00AA00686F13}")
             End If
-            If My.Computer.Registry.GetValue("HKEY_CLASSES_ROOT\ MIME \ Database \ Content Type\application/json", "Encoding", Nothing) Is Nothing Then
-                subkey.SetValue("Encoding", "dword:00080000")
+            If My.Computer.Registry.GetValue("HKEY_CLASSES_ROOT\MIME\Database\Content Type\application/json", "Encoding", Nothing) Is Nothing Then
+                subkey.SetValue("Encoding", &H80000, RegistryValueKind.DWord)
             End If
             subkey.Close()
             userRoot.Close()
@@ -276,7 +276,7 @@ L4:
                 subkey1.SetValue("CLSID", "{25336920-03F9-11cf-8FD0-00AA00686F13}")
             End If
             If My.Computer.Registry.GetValue("HKEY_CLASSES_ROOT\MIME\Database\Content Type\text/json", "Encoding", Nothing) Is Nothing Then
-                subkey1.SetValue("Encoding", "dword:00080000")
+                subkey1.SetValue("Encoding", &H80000, RegistryValueKind.DWord)
             End If
             subkey1.Close()
             userRoot1.Close()

@@ -66,10 +66,10 @@ Module VbModMenuSet
                 Else '--有自动关机，
                     VbfrmXYBYMain.播完关机ToolStripMenuItem.Checked = True
                     VbfrmBoYingZhuShou.播完关机ToolStripMenuItem.Checked = True
-                    ' Scans from slot 99 down to 1 for the last slot with a nonzero time and a
+                    ' Scans from slot 99 down to 0 for the last slot with a nonzero time and a
                     ' non-blank path. If slot 0 has no time, the table counts as empty: the option
                     ' stays checked but no power-off time is set.
-                    For sx = 99 To 1 Step -1
+                    For sx = 99 To 0 Step -1
                         If szTimer(0) = 0 Then
                             AutoChoseTime = 0
                             VbfrmXYBYMain.播完关机ToolStripMenuItem.Checked = True
@@ -134,7 +134,7 @@ Module VbModMenuSet
                 If VbfrmXYBYMain.播完关机ToolStripMenuItem.Checked = False Then
                     VbfrmXYBYMain.播完关机ToolStripMenuItem.Checked = True
                     VbfrmBoYingZhuShou.播完关机ToolStripMenuItem.Checked = True
-                    For liItemM = 99 To 1 Step -1
+                    For liItemM = 99 To 0 Step -1
                         If szTimer(0) = 0 Then
                             AutoChoseTime = 0
                             VbfrmXYBYMain.播完关机ToolStripMenuItem.Checked = True

@@ -37,6 +37,25 @@ Public Class MainMenuTests
                 Assert.Equal({"0000", "音乐", "歌.mp3"}, Row(1))
                 Assert.Equal({"", "", ""}, Row(2))
                 Assert.Empty(Messages)
+
+                '检查不通过时，已保存的文件不变
+                Grid().Rows(0).Cells(0).Value = ""
+                Main().保存SToolStripMenuItem.PerformClick()
+                MyProject.Forms.VbfrmEditTime.Close()
+                HsOpenFile(list)
+                Assert.Equal({"0800", "第一节", "上课.mp3"}, Row(0))
+
+                '新建的铃声另存为到更长的文件上
+                Main().新建铃声ToolStripMenuItem.PerformClick()
+                Grid().Rows(0).SetValues("0900", "第二节", "上课.mp3")
+                Main().SaveFileDialog1.OverwritePrompt = False '覆盖已有文件，如同用户确认
+                Files.Enqueue(list)
+                Main().另存为ToolStripMenuItem.PerformClick()
+                Assert.Equal(list, MyProject.Forms.VbfrmEditTime.Text)
+                MyProject.Forms.VbfrmEditTime.Close()
+                HsOpenFile(list)
+                Assert.Equal({"0900", "第二节", "上课.mp3"}, Row(0))
+                Assert.Equal({"", "", ""}, Row(1))
             End Sub)
     End Sub
 
@@ -80,11 +99,14 @@ Public Class MainMenuTests
                 FilePut(1, New FleHead With {.Time = "0730", .Name = "早读", .Mpath = "早读.mp3"}, 1)
                 FileClose(1)
 
+                Main().新建课间播放ToolStripMenuItem.PerformClick()
                 Main().恢复自动保存的铃声ToolStripMenuItem.PerformClick()
 
                 Assert.Equal("新建铃声", MyProject.Forms.VbfrmEditTime.Text)
                 Assert.Equal({"0730", "早读", "早读.mp3"}, Row(0))
                 Assert.True(Main().ToolSInsert.Enabled)
+                Main().检查ToolStripMenuItem.PerformClick()
+                Assert.Equal({"暂时未发现错误"}, Messages)
             End Sub)
     End Sub
 
@@ -140,6 +162,11 @@ Public Class MainMenuTests
                 Assert.False(Main().播完关机ToolStripMenuItem.Checked)
                 Assert.False(player.播完关机ToolStripMenuItem.Checked)
                 Assert.Equal(0, AutoChoseTime)
+
+                '只有第一个铃声
+                ResetTimerSlots() : szTimer(0) = 1650 : szPath(0) = "放学.mp3"
+                Main().播完关机ToolStripMenuItem.PerformClick()
+                Assert.Equal(1720, AutoChoseTime)
             End Sub)
     End Sub
 

@@ -120,7 +120,7 @@ Public Class RuleTests
     <Fact>
     Public Sub BreakFilesComeFromTheClosestRow()
         Run(Sub()
-                Dim folders As String() = {FolderWith("a.mp3", "b.wav", "c.txt"), FolderWith("d.mp3"), FolderWith("e.mp3"), FolderWith("f.mp3")}
+                Dim folders As String() = {FolderWith("a.mp3", "b.wav", "c.txt", "g.MIDI"), FolderWith("d.mp3"), FolderWith("e.mp3"), FolderWith("f.mp3")}
                 Dim list As String = IO.Path.Combine(NewFolder(), "课间.fkx")
                 SaveSettings("每天.fls", list)
                 WeekNumber = 30
@@ -128,9 +128,9 @@ Public Class RuleTests
 
                 SaveList(list, rows)
                 HsAddKxPlayFile(32)
-                Assert.Equal(1, szPlayNum)
-                Assert.Equal({"a.mp3", "b.wav"}, {szKxPlay(0), szKxPlay(1)}.Select(Function(file) IO.Path.GetFileName(file)).OrderBy(Function(name) name))
-                Assert.Equal("", szKxPlay(2))
+                Assert.Equal(2, szPlayNum)
+                Assert.Equal({"a.mp3", "b.wav", "g.MIDI"}, {szKxPlay(0), szKxPlay(1), szKxPlay(2)}.Select(Function(file) IO.Path.GetFileName(file)).OrderBy(Function(name) name))
+                Assert.Equal("", szKxPlay(3))
                 For pass As Integer = 2 To 4
                     SaveList(list, rows.Take(5 - pass).ToArray())
                     HsAddKxPlayFile(32)
@@ -142,10 +142,11 @@ Public Class RuleTests
     <Fact>
     Public Sub UserBreakSlotMatchesWhenItIsNearOrUnderWay()
         Run(Sub()
-                Dim folders As String() = {FolderWith("a.mp3"), FolderWith("b.mp3")}
+                Dim folders As String() = {FolderWith("a.mp3"), FolderWith("b.AIFF"), FolderWith("c.mp3")}
                 Dim list As String = IO.Path.Combine(NewFolder(), "课间.fkx")
-                SaveList(list, {"3", "10051030", folders(0)}, {"0", "13001400", folders(1)})
+                SaveList(list, {"3", "10051030", folders(0)}, {"0", "13001400", folders(1)}, {"0", "15001600", folders(2)})
                 SaveSettings("每天.fls", list)
+                IO.Directory.Delete(folders(2), True)
                 WeekNumber = 30
 
                 NowTimeed = 1000
@@ -155,6 +156,10 @@ Public Class RuleTests
                 NowTimeed = 1330
                 Assert.Equal(1, HsUerSetKjPlayTime())
                 Assert.Equal({1300, 1400}, {StarTTime, EndKxTime})
+                Assert.Equal(IO.Path.Combine(folders(1), "b.AIFF"), szKxPlay(0))
+                NowTimeed = 1530
+                Assert.Equal(1, HsUerSetKjPlayTime())
+                Assert.Equal({1500, 1600}, {StarTTime, EndKxTime})
                 NowTimeed = 1200
                 Assert.Equal(0, HsUerSetKjPlayTime())
             End Sub)
@@ -182,6 +187,7 @@ Public Class RuleTests
     <InlineData(1, 1650, 1720)>
     <InlineData(1, 1530, 1600)>
     <InlineData(1, 1735, 1805)>
+    <InlineData(1, 0, 830)>
     <InlineData(0, 1650, 0)>
     Public Sub PowerOffIsHalfAnHourAfterTheLastBell(chosen As Integer, lastBell As Integer, expected As Integer)
         Run(Sub()
@@ -302,6 +308,9 @@ Public Class RuleTests
                 Bells(800, 1600, 1650, 1750)
                 HsSetkjPlayIs()
                 Assert.Equal({1630, 1600}, {kjPlayIs, StarTTime})
+                Bells(945, 1650)
+                HsSetkjPlayIs()
+                Assert.Equal(1015, kjPlayIs)
 
                 SaveList(list, {"0", "17001800", folder})
                 HsSetkjPlayIs()

@@ -5,6 +5,8 @@ Public Class StartTests
                 Dim list As String = IO.Path.Combine(NewFolder(), "每天.fls")
                 SaveList(list, {"0800", "第一节", "上课.mp3"}, {"0845", "下课", "铃声\下课.mp3"})
                 SaveSettings(list)
+                Dim json As String = "MIME\Database\Content Type\application/json"
+                Microsoft.Win32.Registry.ClassesRoot.DeleteSubKeyTree(json, False)
 
                 MyProject.Forms.VbfrmXYBYMain.Show()
 
@@ -13,6 +15,7 @@ Public Class StartTests
                 Assert.Equal(Application.StartupPath & "\media\铃声\下课.mp3", szPath(1))
                 Assert.Equal("当前方案：" & list, MyProject.Forms.VbfrmXYBYMain.ToolXDangQianFangAn.Text)
                 Assert.Empty(Messages)
+                Assert.Equal(&H80000, Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(json).GetValue("Encoding"))
             End Sub)
     End Sub
 End Class
