@@ -5,22 +5,22 @@ Partial Module BellScheduleHelper
     ''' Navigate returns before the reply loads; the answer is parsed later from WebBrowser3 by
     ''' HsDayIsSet(3) or HsWebDocTexIs(3).
     ''' </summary>
-    Public Sub HsAddTomorromTo()
+    Public Sub HsAddTomorrowTo()
         On Error GoTo ErrCosHaveErr
-        BjTomorrom = Format(Date.Now.AddDays(1), "yyyyMMdd")
+        BjTomorrow = Format(Date.Now.AddDays(1), "yyyyMMdd")
         ' Cleared first so a read before the new reply arrives sees empty text and yields 4
         ' instead of an earlier answer.
         VbfrmBoYingZhuShou.WebBrowser3.DocumentText = ""
         Dim srlGetWeb As String
-        srlGetWeb = "http://api.goseek.cn/Tools/holiday?date=" & BjTomorrom
+        srlGetWeb = "http://api.goseek.cn/Tools/holiday?date=" & BjTomorrow
         VbfrmBoYingZhuShou.WebBrowser3.Navigate(srlGetWeb)
         Exit Sub
 ErrCosHaveErr:
-        TomorromIs = 4
+        TomorrowIs = 4
         VbfrmBoYingZhuShou.WebBrowser3.DocumentText = ""
     End Sub
     ''' <summary>
-    ''' YesTodTom 1, 2 or 3 reads WebBrowser1, 2 or 3 and sets YesterdayIs, TodayayIs or TomorromIs;
+    ''' YesTodTom 1, 2 or 3 reads WebBrowser1, 2 or 3 and sets YesterdayIs, TodayIs or TomorrowIs;
     ''' other values parse nothing but still run the rebuild below.
     ''' </summary>
     Public Sub HsDayIsSet(ByVal YesTodTom As Integer)
@@ -55,18 +55,18 @@ ErrCosHaveErr:
                 'todayIs
                 tdDoc = Trim(VbfrmBoYingZhuShou.WebBrowser2.DocumentText)
                 If tdDoc = "" Then
-                    TodayayIs = 4
+                    TodayIs = 4
                 Else
                     tdDoc = Right(tdDoc, 2)
                     tdDoc = Left(tdDoc, 1)
                     If InStrRev(tdDoc, "0") = 0 And InStrRev(tdDoc, "1") = 0 And InStrRev(tdDoc, "2") = 0 And InStrRev(tdDoc, "3") = 0 Then
-                        TodayayIs = 4
+                        TodayIs = 4
                     Else
                         Select Case CInt(tdDoc)
                             Case 0, 2
-                                TodayayIs = 1
+                                TodayIs = 1
                             Case 1, 3
-                                TodayayIs = 2
+                                TodayIs = 2
                         End Select
                     End If
                 End If
@@ -74,18 +74,18 @@ ErrCosHaveErr:
                 'tomorrowIs
                 tdDoc = Trim(VbfrmBoYingZhuShou.WebBrowser3.DocumentText)
                 If tdDoc = "" Then
-                    TomorromIs = 4
+                    TomorrowIs = 4
                 Else
                     tdDoc = Right(tdDoc, 2)
                     tdDoc = Left(tdDoc, 1)
                     If InStrRev(tdDoc, "0") = 0 And InStrRev(tdDoc, "1") = 0 And InStrRev(tdDoc, "2") = 0 And InStrRev(tdDoc, "3") = 0 Then
-                        TomorromIs = 4
+                        TomorrowIs = 4
                     Else
                         Select Case CInt(tdDoc)
                             Case 0, 2
-                                TomorromIs = 1
+                                TomorrowIs = 1
                             Case 1, 3
-                                TomorromIs = 2
+                                TomorrowIs = 2
                         End Select
                     End If
                 End If
@@ -97,8 +97,8 @@ ErrCosHaveErr:
         ' an error that ends the routine silently.
         ReDoyesOrNo = CInt(Right(WeekNumber, 1))
 
-        ' This tests TomorromIs whichever day YesTodTom parsed above.
-        If TomorromIs = 2 And ReDoyesOrNo <> 0 Then
+        ' This tests TomorrowIs whichever day YesTodTom parsed above.
+        If TomorrowIs = 2 And ReDoyesOrNo <> 0 Then
 
             Dim TomT As Integer
             TomT = 0
@@ -158,7 +158,7 @@ ErrCosHaveErr:
             ' Only this branch calls HsSetkjPlayIs.
             HsSetkjPlayIs()
 
-        ElseIf TomorromIs = 1 And ReDoyesOrNo <> 0 Then
+        ElseIf TomorrowIs = 1 And ReDoyesOrNo <> 0 Then
             Dim vbProProgressSet As Integer
             Dim vbProProgressApp As String
             Dim vbProProgressHead As FleHead

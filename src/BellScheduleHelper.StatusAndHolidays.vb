@@ -221,17 +221,17 @@ Fle01:  FileClose()
         ElseIf Len(Trim(VbfrmBoYingZhuShou.WebBrowser1.DocumentText)) <> 23 Then
             HsAddYesterdayTo()
         ElseIf Len(Trim(VbfrmBoYingZhuShou.WebBrowser3.DocumentText)) <> 23 Then
-            HsAddTomorromTo()
+            HsAddTomorrowTo()
         Else '整合数据去除4：一般情况就是整合后就不包含4了(除非联网下载数据中断。)
             If Len(Trim(VbfrmBoYingZhuShou.WebBrowser1.DocumentText)) = 23 And YesterdayIs = 4 Then HsDayIsSet(1)
-            If Len(Trim(VbfrmBoYingZhuShou.WebBrowser2.DocumentText)) = 23 And TodayayIs = 4 Then HsDayIsSet(2)
-            If Len(Trim(VbfrmBoYingZhuShou.WebBrowser3.DocumentText)) = 23 And TomorromIs = 4 Then HsDayIsSet(3)
+            If Len(Trim(VbfrmBoYingZhuShou.WebBrowser2.DocumentText)) = 23 And TodayIs = 4 Then HsDayIsSet(2)
+            If Len(Trim(VbfrmBoYingZhuShou.WebBrowser3.DocumentText)) = 23 And TomorrowIs = 4 Then HsDayIsSet(3)
             ' BjThreeDay is searched as text for the digit 4. No 4 means all three days are known.
             If InStrRev(BjThreeDay, 4) = 0 Then
                 Exit Sub
             Else
                 ' One digit per day, for example yesterday 2, today 1, tomorrow 1 gives 211.
-                BjThreeDay = YesterdayIs * 100 + TodayayIs * 10 + TomorromIs
+                BjThreeDay = YesterdayIs * 100 + TodayIs * 10 + TomorrowIs
                 Exit Sub
             End If
         End If
@@ -249,13 +249,13 @@ Fle01:  BjThreeDay = 444
         BjToday = Format(Now, "yyyyMMdd")
         ' Only when the date reaches the stored tomorrow do the statuses move back one day; the
         ' new tomorrow becomes 4, meaning unknown.
-        If BjToday = BjTomorrom Then
-            YesterdayIs = TodayayIs : BjYesterday = Format(Now().AddDays(-1), "yyyyMMdd")
-            TodayayIs = TomorromIs : BjTomorrom = Format(Now().AddDays(+1), "yyyyMMdd")
-            TomorromIs = 4
+        If BjToday = BjTomorrow Then
+            YesterdayIs = TodayIs : BjYesterday = Format(Now().AddDays(-1), "yyyyMMdd")
+            TodayIs = TomorrowIs : BjTomorrow = Format(Now().AddDays(+1), "yyyyMMdd")
+            TomorrowIs = 4
         End If
         '今天已经转过来的数据需要更新：
-        If TodayayIs = 4 Then
+        If TodayIs = 4 Then
             VbfrmBoYingZhuShou.WebBrowser2.DocumentText = ""
             Dim IpTody$ = ("http://api.goseek.cn/Tools/holiday?date=" & BjToday)
             VbfrmBoYingZhuShou.WebBrowser2.Navigate(IpTody)
@@ -263,7 +263,7 @@ Fle01:  BjThreeDay = 444
         '昨天的还没有获取：
         If YesterdayIs = 4 Then HsAddYesterdayTo()
         '明天的已经转过来了。这里不用更新的。
-        If TomorromIs = 4 Then HsAddTomorromTo()
+        If TomorrowIs = 4 Then HsAddTomorrowTo()
         Exit Sub
 ' Clearing WebBrowser2 makes its length differ from 23, so the next HsJianGeToDo call fetches
 ' today again.

@@ -65,12 +65,12 @@ Module VbModDimBuFen
         ' The yyyyMMdd string is converted to an eight-digit Integer, which fits within Integer
         ' range.
         VbModDimBuFen.BjToday = Format(Now, "yyyyMMdd")
-        VbModDimBuFen.TodayayIs = 4
+        VbModDimBuFen.TodayIs = 4
         VbModDimBuFen.bjEndLsR = 0
         VbModDimBuFen.BjYesterday = Format(Now.AddDays(-1), "yyyyMMdd")
         VbModDimBuFen.YesterdayIs = 4
-        VbModDimBuFen.BjTomorrom = Format(Now.AddDays(1), "yyyyMMdd")
-        VbModDimBuFen.TomorromIs = 4
+        VbModDimBuFen.BjTomorrow = Format(Now.AddDays(1), "yyyyMMdd")
+        VbModDimBuFen.TomorrowIs = 4
         VbModDimBuFen.BjThreeDay = 444
 
         VbModDimBuFen.bjGaoZhongIs = 4
@@ -88,11 +88,11 @@ Module VbModDimBuFen
     ''' when ResetState runs.
     ''' </summary>
     Public BjToday As Integer = Format(Now, "yyyyMMdd")
-    Public TodayayIs As Integer = 4
+    Public TodayIs As Integer = 4
     Public BjYesterday As Integer = Format(Now.AddDays(-1), "yyyyMMdd")
     Public YesterdayIs As Integer = 4
-    Public BjTomorrom As Integer = Format(Now.AddDays(1), "yyyyMMdd")
-    Public TomorromIs As Integer = 4 '时间段选择中，比较开始按钮时间段的高中日期的高中时间，0不匹配，1带后面时间，2不带后面时间 
+    Public BjTomorrow As Integer = Format(Now.AddDays(1), "yyyyMMdd")
+    Public TomorrowIs As Integer = 4 '时间段选择中，比较开始按钮时间段的高中日期的高中时间，0不匹配，1带后面时间，2不带后面时间 
     Public BjThreeDay As Integer = 444
     Public bjGaoZhongIs As Integer = 4
     Public SchoolStageFlag As Integer = 4

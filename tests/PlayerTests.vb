@@ -107,9 +107,9 @@ Public Class PlayerTests
                     WaitFor(Function() NowTimeed <> -1)
                 Next
 
-                Dim todayIs As Integer = If(Today.DayOfWeek = DayOfWeek.Saturday OrElse Today.DayOfWeek = DayOfWeek.Sunday, 2, 1)
-                Assert.Equal({2, todayIs, 2}, {YesterdayIs, TodayayIs, TomorromIs})
-                Assert.Equal(200 + todayIs * 10 + 2, BjThreeDay)
+                Dim expectedToday As Integer = If(Today.DayOfWeek = DayOfWeek.Saturday OrElse Today.DayOfWeek = DayOfWeek.Sunday, 2, 1)
+                Assert.Equal({2, expectedToday, 2}, {YesterdayIs, TodayIs, TomorrowIs})
+                Assert.Equal(200 + expectedToday * 10 + 2, BjThreeDay)
                 Assert.Equal(CStr(If(Today.DayOfWeek = DayOfWeek.Sunday, 7, CInt(Today.DayOfWeek))), HsGetvbProSet("ZmTime"))
                 Assert.Equal(early, HsGetvbProSet("ZmFleName"))
             End Sub)

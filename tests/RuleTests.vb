@@ -281,7 +281,7 @@ Public Class RuleTests
                 HsDayIsSet(1)
                 player.WebBrowser2.DocumentText = ""
                 HsDayIsSet(2)
-                Assert.Equal({2, 4}, {YesterdayIs, TodayayIs})
+                Assert.Equal({2, 4}, {YesterdayIs, TodayIs})
 
                 Dim early As String = IO.Path.Combine(NewFolder(), "提前.fls")
                 SaveList(early, {"0730", "第一节", "上课.mp3"})
@@ -289,7 +289,7 @@ Public Class RuleTests
                 ComputeWeekNumber()
                 player.WebBrowser3.DocumentText = "{""code"":10000,""data"":0}"
                 HsDayIsSet(3)
-                Assert.Equal(1, TomorromIs)
+                Assert.Equal(1, TomorrowIs)
                 Assert.Equal({"5", early}, {HsGetvbProSet("ZmTime"), HsGetvbProSet("ZmFleName")})
             End Sub)
     End Sub
