@@ -3,7 +3,7 @@ Imports System.IO
 Partial Module BellScheduleHelper
     Public Sub HsAddKxTool()
         On Error GoTo jxerr
-        Dim Md5Num As Integer = 0
+        Dim i As Integer = 0
         ' The lists are cleared only when the weekday list already has items, so the first fill
         ' skips clearing.
         If VbfrmXYBYMain.ToolS2Week.Items.Count > 0 Then
@@ -14,8 +14,8 @@ Partial Module BellScheduleHelper
 
         VbfrmXYBYMain.ToolS2Week.Items.Add("请选择")
         VbfrmXYBYMain.ToolS2Week.Items.Add("每天")
-        For Md5Num = 1 To 7
-            VbfrmXYBYMain.ToolS2Week.Items.Add("星期" & ConvertWeekdayLabel(Md5Num))
+        For i = 1 To 7
+            VbfrmXYBYMain.ToolS2Week.Items.Add("星期" & ConvertWeekdayLabel(i))
         Next
         VbfrmXYBYMain.ToolS2Week.Text = "请选择"
 
@@ -35,9 +35,9 @@ Partial Module BellScheduleHelper
 
         Dim mDriveInfo As DriveInfo() = DriveInfo.GetDrives
         Dim zxDriveX As Integer = 0
-        For Md5Num = 0 To mDriveInfo.Length - 1
-            If mDriveInfo(Md5Num).DriveType = DriveType.Fixed Then
-                zxDriveX = Md5Num + 1
+        For i = 0 To mDriveInfo.Length - 1
+            If mDriveInfo(i).DriveType = DriveType.Fixed Then
+                zxDriveX = i + 1
             End If
         Next
         ' zxDriveX is the 1-based index of the last fixed drive, the one HsKongXianFolder copies

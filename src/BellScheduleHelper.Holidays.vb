@@ -139,19 +139,19 @@ ErrCosHaveErr:
 
 
             ' Order matters: slots are cleared and refilled before HsGaoZhongIs and
-            ' ComputeBranchFlag read szTimer and bjEndLsR, and the compaction check needs
-            ' SchoolStageFlag from ComputeBranchFlag.
+            ' HsZhuXiaoIs read szTimer and bjEndLsR, and the compaction check needs
+            ' bjZhuXiaoIs from HsZhuXiaoIs.
             ResetTimerSlots()
             ComputeWeekNumber()
             HsAddPlayTime()
 
             HsGaoZhongIs()
-            ComputeBranchFlag()
-            If BjThreeDay = 121 And SchoolStageFlag = 1 Then
+            HsZhuXiaoIs()
+            If BjThreeDay = 121 And bjZhuXiaoIs = 1 Then
 
                 CompactTimerEntries()
             End If
-            If BjThreeDay = 221 And SchoolStageFlag = 1 Then
+            If BjThreeDay = 221 And bjZhuXiaoIs = 1 Then
                 CompactTimerEntries()
             End If
             HsMainTextSet()
@@ -189,13 +189,13 @@ ErrCosHaveErr:
             HsAddPlayTime()
 
             HsGaoZhongIs()
-            ComputeBranchFlag()
-            If BjThreeDay = 121 And SchoolStageFlag = 1 Then
+            HsZhuXiaoIs()
+            If BjThreeDay = 121 And bjZhuXiaoIs = 1 Then
 
                 CompactTimerEntries()
 
             End If
-            If BjThreeDay = 221 And SchoolStageFlag = 1 Then
+            If BjThreeDay = 221 And bjZhuXiaoIs = 1 Then
 
                 CompactTimerEntries()
             End If
@@ -496,10 +496,10 @@ HsGaoZhongIsErr:
     End Sub
 
     ''' <summary>
-    ''' Sets SchoolStageFlag to 1 when slot 0 is at or below 730 or any slot exceeds 1830, else 0;
+    ''' Sets bjZhuXiaoIs to 1 when slot 0 is at or below 730 or any slot exceeds 1830, else 0;
     ''' errors set 4. Skips under the same guard as HsGaoZhongIs.
     ''' </summary>
-    Public Sub ComputeBranchFlag()
+    Public Sub HsZhuXiaoIs()
         On Error GoTo HsXzOrCqIsErr
         If bjEndLsR = 0 Then
             Exit Sub
@@ -511,27 +511,27 @@ HsGaoZhongIsErr:
         For i = 0 To 99
             ' Each pass tests slot 0, so this decides on the first pass.
             If (szTimer(0) <= 730) Then
-                SchoolStageFlag = 1
+                bjZhuXiaoIs = 1
                 Exit Sub
             End If
         Next
 
 
         If szTimer(bjEndLsR) > 1830 Then
-            SchoolStageFlag = 1
+            bjZhuXiaoIs = 1
             Exit Sub
         End If
 
         For i = 99 To 0 Step -1
             If szTimer(i) > 1830 Then
-                SchoolStageFlag = 1
+                bjZhuXiaoIs = 1
                 Exit Sub
             End If
         Next
-        SchoolStageFlag = 0
+        bjZhuXiaoIs = 0
         Exit Sub
 HsXzOrCqIsErr:
-        SchoolStageFlag = 4
+        bjZhuXiaoIs = 4
     End Sub
 
     ''' <summary>

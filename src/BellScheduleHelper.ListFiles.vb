@@ -31,7 +31,7 @@ Partial Module BellScheduleHelper
         '打开文件
         If Right(FileTrueName, 3) = "fls" Then
             ' 1 marks a bell list; the other branch sets 2 for a break-time list.
-            HistoryOrQuickMode = 1
+            EditListKind = 1
             FileOpen(FKFile, FileTrueName, OpenMode.Random)
             HsHead("fls")
             '打开铃声编辑铃声窗体 --foR循环清空自动带出的录入默认数据--
@@ -69,7 +69,7 @@ Partial Module BellScheduleHelper
             ' Any name not ending in "fls" is opened as a break-time list.
             FileOpen(FKFile, FileTrueName, OpenMode.Random)
             HsHead("fkx")
-            HistoryOrQuickMode = 2
+            EditListKind = 2
             For i = 0 To 4
                 vbfrmEditTime.DataGridView1.Rows(i).Cells(0).Value = ""
                 vbfrmEditTime.DataGridView1.Rows(i).Cells(1).Value = ""
@@ -146,7 +146,7 @@ StrErro:
                 ' This title marks the list as new, so Save asks for a file name instead of
                 ' writing back into the auto-save file.
                 vbfrmEditTime.Text = "新建铃声"
-                HistoryOrQuickMode = 1
+                EditListKind = 1
                 FileClose()
                 vbfrmEditTime.MdiParent = vbfrmXYBYMain
                 vbfrmEditTime.WindowState = FormWindowState.Maximized
@@ -178,7 +178,7 @@ StrErro:
                     i += 1
                 End While
                 vbfrmEditTime.Text = "新建课间播放"
-                HistoryOrQuickMode = 2
+                EditListKind = 2
                 FileClose()
                 vbfrmEditTime.MdiParent = vbfrmXYBYMain
                 vbfrmEditTime.WindowState = FormWindowState.Maximized

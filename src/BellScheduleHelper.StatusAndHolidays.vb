@@ -184,7 +184,7 @@ Fle01:  FileClose()
         Else
             vbfrmTextForm.TextRTBox.Text += "(8)需要播放的铃声：" & bjEndLsR + 1 & "个。" & vbCr
         End If
-        vbfrmTextForm.TextRTBox.Text += "(9)高中：" & bjGaoZhongIs & "。(0非高中，1是高中)" & "住校生情况：" & SchoolStageFlag & "。(0为无住校生，1为有住校生)" & vbCr
+        vbfrmTextForm.TextRTBox.Text += "(9)高中：" & bjGaoZhongIs & "。(0非高中，1是高中)" & "住校生情况：" & bjZhuXiaoIs & "。(0为无住校生，1为有住校生)" & vbCr
         vbfrmTextForm.TextRTBox.Text += "(10)说明：以上各项中的4为软件本身智能处理结果。" & vbCr
         '下面讲已经加载的铃声显示出来。
         vbfrmTextForm.TextRTBox.Text += "{已经加载的铃声}" & vbCr

@@ -31,7 +31,7 @@ Module VbModDimBuFen
     Public StarTTime As Integer
     Public JlFolerN As Integer
     Public bjEndLsR As Integer '标记显示选择开始时间窗口时间为空，还是带之前的值'1EDIT无时间，2，Edit带时间
-    Public HistoryOrQuickMode As Integer '标记结束快选文件时为结果分配变量'0,按时间选歌，EdeitTiem中，1，选文件，EdeitKx快选铃声 
+    Public EditListKind As Integer '编辑窗体中的文件：1为铃声(.fls)，2为课间播放(.fkx)
     Public AutoChoseTime As Integer = 0 '记录自动关机的时间段
     ''' <summary>
     ''' Empties every table and counter, then restores the same defaults the declarations below
@@ -74,7 +74,7 @@ Module VbModDimBuFen
         VbModDimBuFen.BjThreeDay = 444
 
         VbModDimBuFen.bjGaoZhongIs = 4
-        VbModDimBuFen.SchoolStageFlag = 4
+        VbModDimBuFen.bjZhuXiaoIs = 4
         VbModDimBuFen.kjPlayIs = 2359
         ' 100 is the top of the player's 0-100 volume scale.
         VbfrmBoYingZhuShou.AxMediaP.settings.volume = 100
@@ -95,6 +95,6 @@ Module VbModDimBuFen
     Public TomorrowIs As Integer = 4 '时间段选择中，比较开始按钮时间段的高中日期的高中时间，0不匹配，1带后面时间，2不带后面时间 
     Public BjThreeDay As Integer = 444
     Public bjGaoZhongIs As Integer = 4
-    Public SchoolStageFlag As Integer = 4
+    Public bjZhuXiaoIs As Integer = 4
     Public kjPlayIs As Integer = 2359
 End Module

@@ -4,7 +4,7 @@
 ''' </summary>
 Public Class VbfrmEditTime
     Private Sub VbfrmEditTime_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
-        If HistoryOrQuickMode = 2 Then
+        If EditListKind = 2 Then
             HsStarMeunSet("CloseEditKxTime")
         Else
             HsStarMeunSet("CloseEditTime")

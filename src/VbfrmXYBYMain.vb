@@ -18,7 +18,7 @@ Public Class VbfrmXYBYMain
         VbfrmEditTime.Close()
         HsHead("fls")
         VbfrmEditTime.Text = "新建铃声"
-        HistoryOrQuickMode = 1
+        EditListKind = 1
         HsStarMeunSet("LoadEditTime")
         HsShowEditTime()
     End Sub
@@ -27,7 +27,7 @@ Public Class VbfrmXYBYMain
         VbfrmEditTime.Close()
         HsHead("fkx")
         VbfrmEditTime.Text = "新建课间播放"
-        HistoryOrQuickMode = 2
+        EditListKind = 2
         HsStarMeunSet("LoadEditKxTime")
         HsAddKxTool()
         HsShowEditTime()
@@ -65,9 +65,9 @@ Public Class VbfrmXYBYMain
 
     '1为铃声，2为课间播放
     Private Sub 检查ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 检查ToolStripMenuItem.Click
-        If HistoryOrQuickMode = 1 Then
+        If EditListKind = 1 Then
             HsIsErro(0)
-        ElseIf HistoryOrQuickMode = 2 Then
+        ElseIf EditListKind = 2 Then
             HsIsKxErro(0)
         End If
     End Sub

@@ -250,12 +250,12 @@ Public Class RuleTests
                 Dim cases As New Dictionary(Of Integer(), Integer) From {{{700, 1700}, 1}, {{800, 1900}, 1}, {{800, 1700}, 0}}
                 For Each item In cases
                     Bells(item.Key)
-                    ComputeBranchFlag()
-                    Assert.Equal(item.Value, SchoolStageFlag)
+                    HsZhuXiaoIs()
+                    Assert.Equal(item.Value, bjZhuXiaoIs)
                 Next
                 szTimer(5) = 1900
-                ComputeBranchFlag()
-                Assert.Equal(1, SchoolStageFlag)
+                HsZhuXiaoIs()
+                Assert.Equal(1, bjZhuXiaoIs)
             End Sub)
     End Sub
 
