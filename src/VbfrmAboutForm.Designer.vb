@@ -23,7 +23,7 @@ Partial Class VbfrmAboutForm
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.Label1 = New System.Windows.Forms.Label()
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.CloseButton = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
         'Label1
@@ -35,21 +35,21 @@ Partial Class VbfrmAboutForm
         Me.Label1.TabIndex = 0
         Me.Label1.Text = "校园播音助手" & vbCrLf & "按铃声表定时打铃，课间播放音乐，播完关机。"
         '
-        'Button1
+        'CloseButton
         '
-        Me.Button1.Location = New System.Drawing.Point(290, 110)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(82, 28)
-        Me.Button1.TabIndex = 1
-        Me.Button1.Text = "确定"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.CloseButton.Location = New System.Drawing.Point(290, 110)
+        Me.CloseButton.Name = "CloseButton"
+        Me.CloseButton.Size = New System.Drawing.Size(82, 28)
+        Me.CloseButton.TabIndex = 1
+        Me.CloseButton.Text = "确定"
+        Me.CloseButton.UseVisualStyleBackColor = True
         '
         'VbfrmAboutForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(384, 150)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.CloseButton)
         Me.Controls.Add(Me.Label1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.MaximizeBox = False
@@ -61,5 +61,5 @@ Partial Class VbfrmAboutForm
 
     End Sub
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents CloseButton As System.Windows.Forms.Button
 End Class

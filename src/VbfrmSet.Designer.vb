@@ -33,9 +33,9 @@ Partial Class VbfrmSet
         Me.EarlyPreviewButton = New System.Windows.Forms.Button()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.WeekendDayComboBox = New System.Windows.Forms.ComboBox()
-        Me.Button5 = New System.Windows.Forms.Button()
-        Me.Button6 = New System.Windows.Forms.Button()
-        Me.Button7 = New System.Windows.Forms.Button()
+        Me.ApplyButton = New System.Windows.Forms.Button()
+        Me.CloseButton = New System.Windows.Forms.Button()
+        Me.SaveButton = New System.Windows.Forms.Button()
         Me.RichTextBox1 = New System.Windows.Forms.RichTextBox()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.BreakFileTextBox = New System.Windows.Forms.TextBox()
@@ -43,7 +43,7 @@ Partial Class VbfrmSet
         Me.Label5 = New System.Windows.Forms.Label()
         Me.BreakBrowseButton = New System.Windows.Forms.Button()
         Me.GroupBox2 = New System.Windows.Forms.GroupBox()
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.ResetButton = New System.Windows.Forms.Button()
         Me.radiobtIsGaoZhong = New System.Windows.Forms.RadioButton()
         Me.radiobtNoIsGaoZhong = New System.Windows.Forms.RadioButton()
         Me.Label4 = New System.Windows.Forms.Label()
@@ -151,35 +151,35 @@ Partial Class VbfrmSet
         Me.WeekendDayComboBox.Size = New System.Drawing.Size(126, 28)
         Me.WeekendDayComboBox.TabIndex = 3
         '
-        'Button5
+        'ApplyButton
         '
-        Me.Button5.Location = New System.Drawing.Point(26, 543)
-        Me.Button5.Margin = New System.Windows.Forms.Padding(4)
-        Me.Button5.Name = "Button5"
-        Me.Button5.Size = New System.Drawing.Size(89, 28)
-        Me.Button5.TabIndex = 2
-        Me.Button5.Text = "执行"
-        Me.Button5.UseVisualStyleBackColor = True
+        Me.ApplyButton.Location = New System.Drawing.Point(26, 543)
+        Me.ApplyButton.Margin = New System.Windows.Forms.Padding(4)
+        Me.ApplyButton.Name = "ApplyButton"
+        Me.ApplyButton.Size = New System.Drawing.Size(89, 28)
+        Me.ApplyButton.TabIndex = 2
+        Me.ApplyButton.Text = "执行"
+        Me.ApplyButton.UseVisualStyleBackColor = True
         '
-        'Button6
+        'CloseButton
         '
-        Me.Button6.Location = New System.Drawing.Point(364, 543)
-        Me.Button6.Margin = New System.Windows.Forms.Padding(4)
-        Me.Button6.Name = "Button6"
-        Me.Button6.Size = New System.Drawing.Size(83, 28)
-        Me.Button6.TabIndex = 2
-        Me.Button6.Text = "取消"
-        Me.Button6.UseVisualStyleBackColor = True
+        Me.CloseButton.Location = New System.Drawing.Point(364, 543)
+        Me.CloseButton.Margin = New System.Windows.Forms.Padding(4)
+        Me.CloseButton.Name = "CloseButton"
+        Me.CloseButton.Size = New System.Drawing.Size(83, 28)
+        Me.CloseButton.TabIndex = 2
+        Me.CloseButton.Text = "取消"
+        Me.CloseButton.UseVisualStyleBackColor = True
         '
-        'Button7
+        'SaveButton
         '
-        Me.Button7.Location = New System.Drawing.Point(538, 543)
-        Me.Button7.Margin = New System.Windows.Forms.Padding(4)
-        Me.Button7.Name = "Button7"
-        Me.Button7.Size = New System.Drawing.Size(86, 28)
-        Me.Button7.TabIndex = 2
-        Me.Button7.Text = "确定"
-        Me.Button7.UseVisualStyleBackColor = True
+        Me.SaveButton.Location = New System.Drawing.Point(538, 543)
+        Me.SaveButton.Margin = New System.Windows.Forms.Padding(4)
+        Me.SaveButton.Name = "SaveButton"
+        Me.SaveButton.Size = New System.Drawing.Size(86, 28)
+        Me.SaveButton.TabIndex = 2
+        Me.SaveButton.Text = "确定"
+        Me.SaveButton.UseVisualStyleBackColor = True
         '
         'RichTextBox1
         '
@@ -269,14 +269,14 @@ Partial Class VbfrmSet
         Me.GroupBox2.TabStop = False
         Me.GroupBox2.Text = "设置说明："
         '
-        'Button1
+        'ResetButton
         '
-        Me.Button1.Location = New System.Drawing.Point(200, 543)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(87, 28)
-        Me.Button1.TabIndex = 6
-        Me.Button1.Text = "重置"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.ResetButton.Location = New System.Drawing.Point(200, 543)
+        Me.ResetButton.Name = "ResetButton"
+        Me.ResetButton.Size = New System.Drawing.Size(87, 28)
+        Me.ResetButton.TabIndex = 6
+        Me.ResetButton.Text = "重置"
+        Me.ResetButton.UseVisualStyleBackColor = True
         '
         'radiobtIsGaoZhong
         '
@@ -314,12 +314,12 @@ Partial Class VbfrmSet
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 17.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(637, 586)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.ResetButton)
         Me.Controls.Add(Me.GroupBox2)
         Me.Controls.Add(Me.GroupBox1)
-        Me.Controls.Add(Me.Button7)
-        Me.Controls.Add(Me.Button6)
-        Me.Controls.Add(Me.Button5)
+        Me.Controls.Add(Me.SaveButton)
+        Me.Controls.Add(Me.CloseButton)
+        Me.Controls.Add(Me.ApplyButton)
         Me.Font = New System.Drawing.Font("微软雅黑", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
@@ -345,9 +345,9 @@ Partial Class VbfrmSet
     Friend WithEvents EarlyPreviewButton As System.Windows.Forms.Button
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents WeekendDayComboBox As System.Windows.Forms.ComboBox
-    Friend WithEvents Button5 As System.Windows.Forms.Button
-    Friend WithEvents Button6 As System.Windows.Forms.Button
-    Friend WithEvents Button7 As System.Windows.Forms.Button
+    Friend WithEvents ApplyButton As System.Windows.Forms.Button
+    Friend WithEvents CloseButton As System.Windows.Forms.Button
+    Friend WithEvents SaveButton As System.Windows.Forms.Button
     Friend WithEvents RichTextBox1 As System.Windows.Forms.RichTextBox
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents BreakFileTextBox As System.Windows.Forms.TextBox
@@ -355,7 +355,7 @@ Partial Class VbfrmSet
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents BreakBrowseButton As System.Windows.Forms.Button
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents ResetButton As System.Windows.Forms.Button
     Friend WithEvents radiobtNoIsGaoZhong As RadioButton
     Friend WithEvents radiobtIsGaoZhong As RadioButton
     Friend WithEvents Label4 As Label

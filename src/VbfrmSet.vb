@@ -87,7 +87,7 @@ Public Class VbfrmSet
 OooO:
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles ResetButton.Click
         DailyFileTextBox.Text = "" : DailyFileTextBox.Enabled = True : DailyBrowseButton.Text = "设置" : DailyPreviewButton.Enabled = False
         EarlyFileTextBox.Text = "" : EarlyFileTextBox.Enabled = True : EarlyBrowseButton.Text = "设置" : EarlyPreviewButton.Enabled = False
         EarlyFileTextBox.Text = "" : EarlyFileTextBox.Enabled = False : EarlyBrowseButton.Text = "设置" : EarlyPreviewButton.Enabled = False
@@ -180,7 +180,7 @@ OooO:
     ''' Saves the settings and closes the window. Record 4 is never written here. Random mode does
     ''' not truncate, so a record that is not written keeps its earlier content.
     ''' </summary>
-    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
+    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles SaveButton.Click
         Dim ftmb As Integer
         Dim tmbname As String
         Dim tibbb As FleHead
@@ -249,7 +249,7 @@ DeaD11:
         Close()
     End Sub
 
-    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
+    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles CloseButton.Click
         Close()
     End Sub
 
@@ -257,7 +257,7 @@ DeaD11:
     ''' Writes the same records, then applies them at once: recomputes the week and play times and
     ''' refreshes the main window before closing.
     ''' </summary>
-    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
+    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles ApplyButton.Click
         Dim ftmb As Integer
         Dim tmbname As String
         Dim tibbb As FleHead

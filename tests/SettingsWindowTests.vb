@@ -22,7 +22,7 @@ Public Class SettingsWindowTests
     Public Sub OkWritesTheRecordsAndTheWindowShowsThemAgain()
         Run(Sub()
                 Dim files As String() = Lists()
-                Fill(files, "星期六").Button7.PerformClick()
+                Fill(files, "星期六").SaveButton.PerformClick()
 
                 Assert.Equal({files(0), files(1), "6", files(2), "1"}, {HsGetvbProSet("MtFleName"), HsGetvbProSet("ZmFleName"), HsGetvbProSet("ZmTime"), HsGetvbProSet("KxFleName"), HsGetvbProSet("GaoZhongIs")})
                 Dim settings As VbfrmSet = MyProject.Forms.VbfrmSet
@@ -37,7 +37,7 @@ Public Class SettingsWindowTests
         Run(Sub()
                 Dim files As String() = Lists()
                 Dim weekday As Integer = If(Today.DayOfWeek = DayOfWeek.Sunday, 7, CInt(Today.DayOfWeek))
-                Fill(files, "星期" & ConvertWeekdayLabel(CStr(weekday))).Button5.PerformClick()
+                Fill(files, "星期" & ConvertWeekdayLabel(CStr(weekday))).ApplyButton.PerformClick()
 
                 Assert.Equal(files(1), HsGetvbProSet("ZmFleName"))
                 Assert.Equal(weekday * 11, WeekNumber)
@@ -49,12 +49,12 @@ Public Class SettingsWindowTests
     <Fact>
     Public Sub ResetEmptiesTheFileButKeepsThePowerOffChoice()
         Run(Sub()
-                Fill(Lists(), "星期六").Button7.PerformClick()
+                Fill(Lists(), "星期六").SaveButton.PerformClick()
                 HsEndPlayerYesOrNo(1)
                 Dim settings As VbfrmSet = MyProject.Forms.VbfrmSet
                 settings.Show()
 
-                settings.Button1.PerformClick()
+                settings.ResetButton.PerformClick()
 
                 Assert.Equal({"", "", "", "4"}, {HsGetvbProSet("MtFleName") & "", HsGetvbProSet("ZmFleName") & "", HsGetvbProSet("KxFleName") & "", HsGetvbProSet("GaoZhongIs")})
                 Assert.Equal(1, HsEndPlayerYesOrNo(2))
@@ -65,7 +65,7 @@ Public Class SettingsWindowTests
     <Fact>
     Public Sub CancelWritesNothing()
         Run(Sub()
-                Fill(Lists(), "星期六").Button6.PerformClick()
+                Fill(Lists(), "星期六").CloseButton.PerformClick()
 
                 Assert.False(IO.File.Exists(AppFile("vbProHT.set")))
             End Sub)
@@ -75,7 +75,7 @@ Public Class SettingsWindowTests
     Public Sub SavedListThatIsGoneIsNotShown()
         Run(Sub()
                 Dim files As String() = Lists()
-                Fill(files, "星期六").Button7.PerformClick()
+                Fill(files, "星期六").SaveButton.PerformClick()
                 IO.File.Delete(files(0))
 
                 Dim settings As VbfrmSet = MyProject.Forms.VbfrmSet
@@ -91,7 +91,7 @@ Public Class SettingsWindowTests
     Public Sub PreviewOpensTheListInTheEditor()
         Run(Sub()
                 Dim files As String() = Lists()
-                Fill(files, "星期六").Button7.PerformClick()
+                Fill(files, "星期六").SaveButton.PerformClick()
                 Dim settings As VbfrmSet = MyProject.Forms.VbfrmSet
                 settings.Show()
 

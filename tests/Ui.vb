@@ -95,7 +95,7 @@ Friend Module Ui
     End Function
 
     Friend Sub SaveSettings(ByVal dailyList As String, Optional ByVal breakList As String = "", Optional ByVal earlyList As String = "", Optional ByVal weekday As String = "无")
-        FillSettings(dailyList, breakList, earlyList, weekday).Button7.PerformClick()
+        FillSettings(dailyList, breakList, earlyList, weekday).SaveButton.PerformClick()
     End Sub
 
     '处理消息直到条件成立
