@@ -104,10 +104,10 @@ ErrCosHaveErr:
             TomT = 0
             ' DayOfWeek counts Sunday as 0; it is stored as 7 so the saved day runs 1 to 7, e.g.
             ' Sunday writes "7", Wednesday "3".
-            If CInt(Date.Today.DayOfWeek) = 0 Then
+            If Date.Today.DayOfWeek = 0 Then
                 TomT = 7
             Else
-                TomT = CInt(Date.Today.DayOfWeek)
+                TomT = Date.Today.DayOfWeek
             End If
 
             Dim vbProProgressSet As Integer
@@ -177,7 +177,7 @@ ErrCosHaveErr:
             vbProProgressSet = FreeFile()
             FileOpen(vbProProgressSet, vbProProgressApp, OpenMode.Random)
             ' Writes the fixed value 5 into Time instead of a weekday.
-            vbProProgressHead.Time = CStr(5)
+            vbProProgressHead.Time = "5"
             vbProProgressHead.Name = "Zm"
             vbProProgressHead.Mpath = HsMainPath
             FilePut(vbProProgressSet, vbProProgressHead, 2)
@@ -302,7 +302,6 @@ HsRsToPmErr:
         Dim vbProProgressHead As FleHead '定义自定义类型变量vbProProgressHead
         Dim vbProProgressHeadLS As FleHead
         vbProProgressSet = FreeFile() '获取文件系统永恒的数值
-        FreeFile()
 
         vbProProgressApp = Application.StartupPath & "\vbProHT.set"
 
@@ -320,17 +319,17 @@ HsRsToPmErr:
         End If
         vbProProgressSet = FreeFile()
         FileOpen(vbProProgressSet, vbProProgressApp, OpenMode.Random)
-        vbProProgressHead.Time = CStr(0)
+        vbProProgressHead.Time = "0"
         vbProProgressHead.Name = "Mt"
         vbProProgressHead.Mpath = ""
         FilePut(vbProProgressSet, vbProProgressHead, 1) 'Time=0为未赋值Time-1为赋值完成 默认0
 
-        vbProProgressHead.Time = CStr(0)
+        vbProProgressHead.Time = "0"
         vbProProgressHead.Name = "Mt"
         vbProProgressHead.Mpath = ""
         FilePut(vbProProgressSet, vbProProgressHead, 2) 'Time=0为未赋值Time-1为赋值完成 默认0
 
-        vbProProgressHead.Time = CStr(0)
+        vbProProgressHead.Time = "0"
         vbProProgressHead.Name = "Kj"
         vbProProgressHead.Mpath = ""
         FilePut(vbProProgressSet, vbProProgressHead, 3) 'Time=0为未赋值Time-1为赋值完成 默认0
@@ -374,14 +373,13 @@ ErrHsSetReDoErr:
                 Dim vbProProgressHead As FleHead '定义自定义类型变量vbProProgressHead
 
                 vbProProgressSet = FreeFile() '获取文件系统永恒的数值
-                FreeFile()
 
                 vbProProgressApp = Application.StartupPath & "\vbProHT.set"
 
                 vbProProgressHead = New FleHead() '为结构体变量充分赋值！！！
                 FileOpen(vbProProgressSet, vbProProgressApp, OpenMode.Random) '以可读可写的方式打开文件
 
-                vbProProgressHead.Time = CStr(0)
+                vbProProgressHead.Time = "0"
                 vbProProgressHead.Name = "NO"
                 vbProProgressHead.Mpath = "" '赋值
 
@@ -397,14 +395,13 @@ ErrHsSetReDoErr:
                 Dim vbProProgressHead As FleHead '定义自定义类型变量vbProProgressHead
 
                 vbProProgressSet = FreeFile() '获取文件系统永恒的数值
-                FreeFile()
 
                 vbProProgressApp = Application.StartupPath & "\vbProHT.set"
 
                 vbProProgressHead = New FleHead() '为结构体变量充分赋值！！！
                 FileOpen(vbProProgressSet, vbProProgressApp, OpenMode.Random) '以可读可写的方式打开文件
 
-                vbProProgressHead.Time = CStr(1)
+                vbProProgressHead.Time = "1"
                 vbProProgressHead.Name = "Yes"
                 vbProProgressHead.Mpath = "" '赋值
 
@@ -420,7 +417,6 @@ ErrHsSetReDoErr:
                 Dim vbProProgressHead As FleHead '定义自定义类型变量vbProProgressHead
 
                 vbProProgressSet = FreeFile() '获取文件系统永恒的数值
-                FreeFile()
 
                 vbProProgressApp = Application.StartupPath & "\vbProHT.set"
 
@@ -429,7 +425,7 @@ ErrHsSetReDoErr:
 
                 FileGet(vbProProgressSet, vbProProgressHead, 4)
                 If vbProProgressHead.Time = "" Then
-                    vbProProgressHead.Time = CStr(0)
+                    vbProProgressHead.Time = "0"
                 End If
                 FileClose()
                 ' Time is a string, so a non-numeric value fails the conversion to Integer and

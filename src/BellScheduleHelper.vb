@@ -11,7 +11,7 @@ Partial Module BellScheduleHelper
         If Date.Today.DayOfWeek = 0 Then
             If HsGetvbProSet("ZmFleName") <> "" Then
                 If Dir(HsGetvbProSet("ZmFleName"), FileAttribute.Normal) <> "" Then
-                    WeekNumber = CInt(CStr(7) & HsGetvbProSet("ZmTime"))
+                    WeekNumber = CInt("7" & HsGetvbProSet("ZmTime"))
                 Else
                     WeekNumber = 70
                 End If
@@ -23,10 +23,10 @@ Partial Module BellScheduleHelper
                 If Dir(HsGetvbProSet("ZmFleName"), FileAttribute.Normal) <> "" Then
                     WeekNumber = CInt(CStr(Date.Today.DayOfWeek) & HsGetvbProSet("ZmTime"))
                 Else
-                    WeekNumber = CInt(CStr(Date.Today.DayOfWeek) & CStr(0))
+                    WeekNumber = CInt(CStr(Date.Today.DayOfWeek) & "0")
                 End If
             Else
-                WeekNumber = CInt(CStr(Date.Today.DayOfWeek) & CStr(0))
+                WeekNumber = CInt(CStr(Date.Today.DayOfWeek) & "0")
             End If
         End If
     End Sub
@@ -334,34 +334,34 @@ L5:
     ''' </summary>
     Public Function ConvertWeekdayLabel(ByVal pubWeekn As String) As String
         Select Case pubWeekn
-            Case CStr(1)
+            Case "1"
                 Return "一"
-            Case CStr(2)
+            Case "2"
                 Return "二"
-            Case CStr(3)
+            Case "3"
                 Return "三"
-            Case CStr(4)
+            Case "4"
                 Return "四"
-            Case CStr(5)
+            Case "5"
                 Return "五"
-            Case CStr(6)
+            Case "6"
                 Return "六"
-            Case CStr(7)
+            Case "7"
                 Return "日"
             Case "一"
-                Return CStr(1)
+                Return "1"
             Case "二"
-                Return CStr(2)
+                Return "2"
             Case "三"
-                Return CStr(3)
+                Return "3"
             Case "四"
-                Return CStr(4)
+                Return "4"
             Case "五"
-                Return CStr(5)
+                Return "5"
             Case "六"
-                Return CStr(6)
+                Return "6"
             Case "日"
-                Return CStr(7)
+                Return "7"
             Case Else
                 Return ""
         End Select

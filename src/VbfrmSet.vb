@@ -181,9 +181,9 @@ OooO:
     ''' not truncate, so a record that is not written keeps its earlier content.
     ''' </summary>
     Private Sub Button7_Click(sender As Object, e As EventArgs) Handles SaveButton.Click
-        Dim ftmb As Integer
-        Dim tmbname As String
-        Dim tibbb As FleHead
+        Dim vbProProgressSet As Integer
+        Dim vbProProgressApp As String
+        Dim vbProProgressHead As FleHead
         On Error GoTo DeaD11
         ' Without a daily schedule nothing is written. HsVbProSetReDoToZero runs and the window
         ' closes.
@@ -191,50 +191,49 @@ OooO:
             HsVbProSetReDoToZero() : FileClose() : Close() : Return
         End If
         FileClose()
-        ftmb = FreeFile()
-        FreeFile()
-        tmbname = Application.StartupPath & "\vbProHT.set"
-        tibbb = New VbModDimBuFen.FleHead
+        vbProProgressSet = FreeFile()
+        vbProProgressApp = Application.StartupPath & "\vbProHT.set"
+        vbProProgressHead = New VbModDimBuFen.FleHead
         FileClose()
-        FileOpen(ftmb, tmbname, OpenMode.Random)
-        With tibbb
-            .Time = CStr(0) : .Name = "Mt" : .Mpath = DailyFileTextBox.Text
+        FileOpen(vbProProgressSet, vbProProgressApp, OpenMode.Random)
+        With vbProProgressHead
+            .Time = "0" : .Name = "Mt" : .Mpath = DailyFileTextBox.Text
         End With
-        FilePut(ftmb, tibbb, 1)
+        FilePut(vbProProgressSet, vbProProgressHead, 1)
         ' Without an early file, record 2 is still written, with Name "Mt", Time 0 and an empty
         ' path.
         If EarlyFileTextBox.Text = "" Then
-            With tibbb
-                .Time = CStr(0) : .Name = "Mt" : .Mpath = "" : FilePut(ftmb, tibbb, 2)
+            With vbProProgressHead
+                .Time = "0" : .Name = "Mt" : .Mpath = "" : FilePut(vbProProgressSet, vbProProgressHead, 2)
             End With
         Else
-            With tibbb
+            With vbProProgressHead
                 ' Right(…, 1) takes the last character of the combo text, that is the character
                 ' after "星期". ConvertWeekdayLabel converts it for storage.
-                .Time = ConvertWeekdayLabel(Microsoft.VisualBasic.Right(WeekendDayComboBox.Text, 1)) : .Name = "Zm" : .Mpath = EarlyFileTextBox.Text : FilePut(ftmb, tibbb, 2)
+                .Time = ConvertWeekdayLabel(Microsoft.VisualBasic.Right(WeekendDayComboBox.Text, 1)) : .Name = "Zm" : .Mpath = EarlyFileTextBox.Text : FilePut(vbProProgressSet, vbProProgressHead, 2)
             End With
         End If
         If BreakFileTextBox.Text = "" Then
-            With tibbb
-                .Time = CStr(0) : .Name = "Td" : .Mpath = "" : FilePut(ftmb, tibbb, 3)
+            With vbProProgressHead
+                .Time = "0" : .Name = "Td" : .Mpath = "" : FilePut(vbProProgressSet, vbProProgressHead, 3)
             End With
         Else
-            With tibbb
-                .Time = CStr(1) : .Name = "Td" : .Mpath = BreakFileTextBox.Text : FilePut(ftmb, tibbb, 3)
+            With vbProProgressHead
+                .Time = "1" : .Name = "Td" : .Mpath = BreakFileTextBox.Text : FilePut(vbProProgressSet, vbProProgressHead, 3)
             End With
         End If
         ' Time 1, 0 or 4 is read back as GaoZhongIs in Load. 4 means neither button is checked.
         If radiobtIsGaoZhong.Checked = True Then
-            With tibbb
-                .Time = CStr(1) : .Name = "IsGaoZhong" : .Mpath = "高中类学校" : FilePut(ftmb, tibbb, 5)
+            With vbProProgressHead
+                .Time = "1" : .Name = "IsGaoZhong" : .Mpath = "高中类学校" : FilePut(vbProProgressSet, vbProProgressHead, 5)
             End With
         ElseIf radiobtNoIsGaoZhong.Checked = True Then
-            With tibbb
-                .Time = CStr(0) : .Name = "NoIsGaoZhong" : .Mpath = "非高中类学校" : FilePut(ftmb, tibbb, 5)
+            With vbProProgressHead
+                .Time = "0" : .Name = "NoIsGaoZhong" : .Mpath = "非高中类学校" : FilePut(vbProProgressSet, vbProProgressHead, 5)
             End With
         Else
-            With tibbb
-                .Time = CStr(4) : .Name = "未设置" : .Mpath = "让软件自动运算" : FilePut(ftmb, tibbb, 5)
+            With vbProProgressHead
+                .Time = "4" : .Name = "未设置" : .Mpath = "让软件自动运算" : FilePut(vbProProgressSet, vbProProgressHead, 5)
             End With
         End If
         FileClose()
@@ -258,54 +257,53 @@ DeaD11:
     ''' refreshes the main window before closing.
     ''' </summary>
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles ApplyButton.Click
-        Dim ftmb As Integer
-        Dim tmbname As String
-        Dim tibbb As FleHead
+        Dim vbProProgressSet As Integer
+        Dim vbProProgressApp As String
+        Dim vbProProgressHead As FleHead
         On Error GoTo DeaD12
         If DailyFileTextBox.Text = "" Then
             HsVbProSetReDoToZero() : Close() : Return
         End If
 
         FileClose()
-        ftmb = FreeFile()
-        FreeFile()
-        tmbname = Application.StartupPath & "\vbProHT.set"
-        tibbb = New VbModDimBuFen.FleHead
-        FileClose() : FileClose(ftmb)
-        FileOpen(ftmb, tmbname, OpenMode.Random)
-        With tibbb
-            .Time = CStr(0) : .Name = "Mt" : .Mpath = DailyFileTextBox.Text
+        vbProProgressSet = FreeFile()
+        vbProProgressApp = Application.StartupPath & "\vbProHT.set"
+        vbProProgressHead = New VbModDimBuFen.FleHead
+        FileClose() : FileClose(vbProProgressSet)
+        FileOpen(vbProProgressSet, vbProProgressApp, OpenMode.Random)
+        With vbProProgressHead
+            .Time = "0" : .Name = "Mt" : .Mpath = DailyFileTextBox.Text
         End With
-        FilePut(ftmb, tibbb, 1)
+        FilePut(vbProProgressSet, vbProProgressHead, 1)
         If EarlyFileTextBox.Text = "" Then
-            With tibbb
-                .Time = CStr(0) : .Name = "Mt" : .Mpath = "" : FilePut(ftmb, tibbb, 2)
+            With vbProProgressHead
+                .Time = "0" : .Name = "Mt" : .Mpath = "" : FilePut(vbProProgressSet, vbProProgressHead, 2)
             End With
         Else
-            With tibbb
-                .Time = ConvertWeekdayLabel(Microsoft.VisualBasic.Right(WeekendDayComboBox.Text, 1)) : .Name = "Zm" : .Mpath = EarlyFileTextBox.Text : FilePut(ftmb, tibbb, 2)
+            With vbProProgressHead
+                .Time = ConvertWeekdayLabel(Microsoft.VisualBasic.Right(WeekendDayComboBox.Text, 1)) : .Name = "Zm" : .Mpath = EarlyFileTextBox.Text : FilePut(vbProProgressSet, vbProProgressHead, 2)
             End With
         End If
         If BreakFileTextBox.Text = "" Then
-            With tibbb
-                .Time = CStr(0) : .Name = "Kx" : .Mpath = "" : FilePut(ftmb, tibbb, 3)
+            With vbProProgressHead
+                .Time = "0" : .Name = "Kx" : .Mpath = "" : FilePut(vbProProgressSet, vbProProgressHead, 3)
             End With
         Else
-            With tibbb
-                .Time = CStr(1) : .Name = "Kx" : .Mpath = BreakFileTextBox.Text : FilePut(ftmb, tibbb, 3)
+            With vbProProgressHead
+                .Time = "1" : .Name = "Kx" : .Mpath = BreakFileTextBox.Text : FilePut(vbProProgressSet, vbProProgressHead, 3)
             End With
         End If
         If radiobtIsGaoZhong.Checked = True Then
-            With tibbb
-                .Time = CStr(1) : .Name = "IsGaoZhong" : .Mpath = "高中类学校" : FilePut(ftmb, tibbb, 5)
+            With vbProProgressHead
+                .Time = "1" : .Name = "IsGaoZhong" : .Mpath = "高中类学校" : FilePut(vbProProgressSet, vbProProgressHead, 5)
             End With
         ElseIf radiobtNoIsGaoZhong.Checked = True Then
-            With tibbb
-                .Time = CStr(0) : .Name = "NoIsGaoZhong" : .Mpath = "非高中类学校" : FilePut(ftmb, tibbb, 5)
+            With vbProProgressHead
+                .Time = "0" : .Name = "NoIsGaoZhong" : .Mpath = "非高中类学校" : FilePut(vbProProgressSet, vbProProgressHead, 5)
             End With
         Else
-            With tibbb
-                .Time = CStr(4) : .Name = "未设置" : .Mpath = "让软件自动运算" : FilePut(ftmb, tibbb, 5)
+            With vbProProgressHead
+                .Time = "4" : .Name = "未设置" : .Mpath = "让软件自动运算" : FilePut(vbProProgressSet, vbProProgressHead, 5)
             End With
         End If
         FileClose()
