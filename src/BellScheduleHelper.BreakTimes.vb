@@ -116,7 +116,7 @@ L0:
                     ' Times are HHMM integers and are four digits in this range, so Left gives the
                     ' hour; for example, 1150 plus 20 gives 70 minutes, which becomes 12:10 and
                     ' then 1210.
-                    nMinu = CInt(Left(szTimer(N), 2)) + 0
+                    nMinu = CInt(Left(szTimer(N), 2))
                     nSec = CDbl(Right(szTimer(N), 2)) + 20 '设置 延时 分钟
                     nMinu = nMinu + nSec \ 60
                     nSec = nSec Mod 60
@@ -190,7 +190,7 @@ L0:
                         EndKxTime = szTimer(N + 2)
                     Else '时间换算  设置同学们延时
                         Dim nMinu%, nSec%
-                        nMinu = CInt(Left(szTimer(N + 1), 2)) + 0
+                        nMinu = CInt(Left(szTimer(N + 1), 2))
                         nSec = CDbl(Right(szTimer(N + 1), 2)) + 30 '设置 延时 分钟
                         nMinu = nMinu + nSec \ 60
                         nSec = nSec Mod 60
@@ -213,7 +213,7 @@ L0:
                     StarTTime = szTimer(N)
                     '时间换算  设置同学们延时
                     Dim nMinu%, nSec%
-                    nMinu = CInt(Left(szTimer(N), 2)) + 0
+                    nMinu = CInt(Left(szTimer(N), 2))
                     nSec = CDbl(Right(szTimer(N), 2)) + 30 '设置 延时 分钟
                     nMinu = nMinu + nSec \ 60
                     nSec = nSec Mod 60

@@ -56,7 +56,7 @@ Partial Module BellScheduleHelper
         On Error GoTo EndFile
         ' In view mode this exits before any check and returns Nothing rather than "Ok" or "No".
         If VB.Left(VbfrmEditTime.Text, 2) = "查看" Then
-            MsgBox("查看时间状态,无需校验", 0 + 0, "温馨提示：") : Exit Function
+            MsgBox("查看时间状态,无需校验", MsgBoxStyle.OkOnly, "温馨提示：") : Exit Function
         End If
         ' From here on any runtime error, such as CInt on non-numeric text, shows the generic
         ' message and returns "No".
@@ -68,7 +68,7 @@ Partial Module BellScheduleHelper
             ' After row 0, the first blank time ends validation as success. IsSaveOr=0 also shows
             ' the success message.
             If i2 > 0 Then
-                If VB.Trim(VbfrmEditTime.DataGridView1.Rows(i2).Cells("A1").Value) = "" And IsSaveOr = 0 Then : MsgBox("暂时未发现错误", 0 + 0, "温馨提示：") : Return "Ok" : End If
+                If VB.Trim(VbfrmEditTime.DataGridView1.Rows(i2).Cells("A1").Value) = "" And IsSaveOr = 0 Then : MsgBox("暂时未发现错误", MsgBoxStyle.OkOnly, "温馨提示：") : Return "Ok" : End If
                 If VB.Trim(VbfrmEditTime.DataGridView1.Rows(i2).Cells("A1").Value) = "" And IsSaveOr = 1 Then : Return "Ok" : End If
             End If
             ' If the next row has a time that is earlier and not 0000, it is out of order. The
@@ -84,33 +84,33 @@ Partial Module BellScheduleHelper
             If VB.Trim(VbfrmEditTime.DataGridView1.Rows(i2).Cells("A3").Value) = "" Or VB.Right(VB.Trim(VbfrmEditTime.DataGridView1.Rows(i2).Cells("A3").Value), 3) <> "mp3" Then GoTo ErroMeFilePath
         Next i2
         If IsSaveOr = 0 Then
-            MsgBox("暂时未发现错误", 0 + 0, "温馨提示：")
+            MsgBox("暂时未发现错误", MsgBoxStyle.OkOnly, "温馨提示：")
         End If
         Return "Ok"
 ErroMeRow:
-        MsgBox("第" & CStr(i2 + 1) & "行的时间错误", 0 + 0, "温馨提示：")
+        MsgBox("第" & CStr(i2 + 1) & "行的时间错误", MsgBoxStyle.OkOnly, "温馨提示：")
         If VbfrmEditTime.Text = "" Then VbfrmEditTime.Text = "温馨提示：第" & CStr(i2 + 1) & "行的时间错误"
         VbfrmEditTime.DataGridView1.CurrentCell = VbfrmEditTime.DataGridView1(0, i2)
         Return "No"
 ErroMeFilePath:
-        MsgBox("第" & CStr(i2 + 1) & "行的音乐路径未设置或音乐文件不存在", 0 + 0, "温馨提示：")
+        MsgBox("第" & CStr(i2 + 1) & "行的音乐路径未设置或音乐文件不存在", MsgBoxStyle.OkOnly, "温馨提示：")
         If VbfrmEditTime.Text = "" Then VbfrmEditTime.Text = "温馨提示：第" & CStr(i2 + 1) & "行的音乐路径未设置或音乐文件不存在"
         VbfrmEditTime.DataGridView1.CurrentCell = VbfrmEditTime.DataGridView1(2, i2)
         Return "No"
 ErroCount:
-        MsgBox("第" & CStr(i2 + 2) & "行的时间与前一行存在逻辑错误", 0 + 0, "温馨提示：")
+        MsgBox("第" & CStr(i2 + 2) & "行的时间与前一行存在逻辑错误", MsgBoxStyle.OkOnly, "温馨提示：")
         If VbfrmEditTime.Text = "" Then VbfrmEditTime.Text = "温馨提示：第" & CStr(i2 + 2) & "行的时间与前一行存在逻辑错误"
         VbfrmEditTime.DataGridView1.CurrentCell = VbfrmEditTime.DataGridView1(0, i2 + 1)
         Return "No"
 ErroTishi:
-        MsgBox("未知错误，请重新编辑。估计是多行数据逻辑不通", 0 + 0, "温馨提示：")
+        MsgBox("未知错误，请重新编辑。估计是多行数据逻辑不通", MsgBoxStyle.OkOnly, "温馨提示：")
         Return "No"
 EndFile:
     End Function
     Function HsIsKxErro(ByVal IsSaveOr As Integer) As String
         On Error GoTo EndFile
         If VB.Left(VbfrmEditTime.Text, 2) = "查看" Then
-            MsgBox("查看时间状态,无需校验", 0 + 0, "温馨提示：") : Return "ok"
+            MsgBox("查看时间状态,无需校验", MsgBoxStyle.OkOnly, "温馨提示：") : Return "ok"
         End If
         Dim I0 As Integer
         Dim iCount As Integer
@@ -132,7 +132,7 @@ EndFile:
             End If
             If My.Computer.FileSystem.DirectoryExists(VB.Trim(VbfrmEditTime.DataGridView1.Rows(I0).Cells("A3").Value)) Then
                 ' The folder counts as usable only if some file exists in it or any subfolder.
-                If System.IO.Directory.GetFiles(VB.Trim(VbfrmEditTime.DataGridView1.Rows(I0).Cells("A3").Value), "*.*", System.IO.SearchOption.AllDirectories).Length > CType(0, Long) Then
+                If System.IO.Directory.GetFiles(VB.Trim(VbfrmEditTime.DataGridView1.Rows(I0).Cells("A3").Value), "*.*", System.IO.SearchOption.AllDirectories).Length > 0 Then
 
                 Else
                     GoTo ErroMeFilePathKong
@@ -150,7 +150,7 @@ EndFile:
         ix = 0 : sA = "" : sB = ""
         For I0 = 0 To iCount - 2
             If I0 > 0 Then
-                If VB.Trim(VbfrmEditTime.DataGridView1.Rows(I0).Cells("A1").Value) = "" And IsSaveOr = 0 Then : MsgBox("暂时未发现错误", 0 + 0, "温馨提示：") : Return "Ok" : End If
+                If VB.Trim(VbfrmEditTime.DataGridView1.Rows(I0).Cells("A1").Value) = "" And IsSaveOr = 0 Then : MsgBox("暂时未发现错误", MsgBoxStyle.OkOnly, "温馨提示：") : Return "Ok" : End If
                 If VB.Trim(VbfrmEditTime.DataGridView1.Rows(I0).Cells("A1").Value) = "" And IsSaveOr = 1 Then : Return "Ok" : End If
             End If
             ' The duplicate key is weekday joined with period, e.g. "3" and "08001200" give
@@ -164,35 +164,35 @@ EndFile:
         Next I0
 NoErro:
         If IsSaveOr = 0 Then
-            MsgBox("暂时未发现错误", 0 + 0, "温馨提示：")
+            MsgBox("暂时未发现错误", MsgBoxStyle.OkOnly, "温馨提示：")
         End If
         Return "Ok"
 ErroMeRow:
-        MsgBox("第" & CStr(I0 + 1) & "行非星期几", 0 + 0, "温馨提示：")
+        MsgBox("第" & CStr(I0 + 1) & "行非星期几", MsgBoxStyle.OkOnly, "温馨提示：")
         VbfrmEditTime.DataGridView1.CurrentCell = VbfrmEditTime.DataGridView1(0, I0)
         Return "No"
 ErroMeTime:
-        MsgBox("第" & CStr(I0 + 1) & "行非空间时间段标识", 0 + 0, "温馨提示：")
+        MsgBox("第" & CStr(I0 + 1) & "行非空间时间段标识", MsgBoxStyle.OkOnly, "温馨提示：")
         VbfrmEditTime.DataGridView1.CurrentCell = VbfrmEditTime.DataGridView1(1, I0)
         Return "No"
 ErroMeFilePathCunZi:
-        MsgBox("第" & CStr(I0 + 1) & "行设置的目录不存在", 0 + 0, "温馨提示：")
+        MsgBox("第" & CStr(I0 + 1) & "行设置的目录不存在", MsgBoxStyle.OkOnly, "温馨提示：")
         VbfrmEditTime.DataGridView1.CurrentCell = VbfrmEditTime.DataGridView1(2, I0)
         Return "No"
 ErroMeFilePathKong:
-        MsgBox("第" & CStr(I0 + 1) & "行目录下没有任何文件", 0 + 0, "温馨提示：")
+        MsgBox("第" & CStr(I0 + 1) & "行目录下没有任何文件", MsgBoxStyle.OkOnly, "温馨提示：")
         VbfrmEditTime.DataGridView1.CurrentCell = VbfrmEditTime.DataGridView1(2, I0)
         Return "No"
 ErroMeGeShi:
-        MsgBox("第" & CStr(I0 + 1) & "行数据格式错误", 0 + 0, "温馨提示：")
+        MsgBox("第" & CStr(I0 + 1) & "行数据格式错误", MsgBoxStyle.OkOnly, "温馨提示：")
         VbfrmEditTime.DataGridView1.CurrentCell = VbfrmEditTime.DataGridView1(0, I0)
         Return "No"
 ErroCount:
-        MsgBox("第" & CStr(I0 + 1) & "行存在时间逻辑错误，请修正。", 0 + 0, "温馨提示：")
+        MsgBox("第" & CStr(I0 + 1) & "行存在时间逻辑错误，请修正。", MsgBoxStyle.OkOnly, "温馨提示：")
         VbfrmEditTime.DataGridView1.CurrentCell = VbfrmEditTime.DataGridView1(0, I0)
         Return "No"
 EndFile:
-        MsgBox("未定义的错误", 0 + 0, "温馨提示：")
+        MsgBox("未定义的错误", MsgBoxStyle.OkOnly, "温馨提示：")
         Return "No"
 RowCount:
         ' Either answer returns "No", so the caller has to validate again after a row is removed.
